@@ -14,6 +14,17 @@ Module Module1
     Public ProvinciaDocfa As String
     Public XX1 As Integer = 0 'x di partenza dei campi di immissione dati
     Public YY1 As Single = 0  'y di partenza dei campi di immissione dati
+    Public CartellaOK_Geo As String = Application.StartupPath 'cartella del programma
+    Public Connessione As Integer '-1 = nessuna rete
+    Public FileRemoto, FileLocale As String 'indirizzo da scaricare e file di destinazione
+
+    Public Sub VerificaConnessione()
+        Connessione = If(My.Computer.Network.IsAvailable, 0, -1)
+    End Sub
+    Public Sub DownLoadDiretto() 'scarica FileRemoto in FileLocale, sovrascrivendolo
+        My.Computer.FileSystem.CreateDirectory(IO.Path.GetDirectoryName(FileLocale))
+        My.Computer.Network.DownloadFile(FileRemoto, FileLocale, "", "", False, 100000, True)
+    End Sub
 
     Public Sub VerificaAggiornamenti() 'finestra per vedere la finestra degli aggiornamenti di Docfa
         VerificaConnessione()
@@ -47,8 +58,7 @@ Module Module1
         a = Replace(a, ".</li>", "")
         a = Replace(a, "</li>", "")
         a = Replace(a, vbTab, "")
-        ' ASCII encoding turns accented letters into "?".
-        My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt", a, False, System.Text.Encoding.ASCII)
+        My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt", a, False, System.Text.Encoding.UTF8)
         a = CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt"
         Dim anotepadLocation As String
         anotepadLocation = Environment.GetFolderPath(Environment.SpecialFolder.System)
@@ -77,7 +87,7 @@ Module Module1
             ' An empty path means the dialog was cancelled, and End then closes the whole program.
             If CartellaDocfa <> "" Then
 
-                My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\" + "OK_GeoPlan.TXT", CartellaDocfa, False, System.Text.Encoding.ASCII) 'deriva da quando l'utente deve comunicare dove sta Docfa! La salva nel file di settaggio
+                My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\" + "OK_GeoPlan.TXT", CartellaDocfa, False, System.Text.Encoding.UTF8) 'deriva da quando l'utente deve comunicare dove sta Docfa! La salva nel file di settaggio
 
 
 
