@@ -1,5 +1,4 @@
 ' Le prove dei due lavori di Module1; quella degli aggiornamenti vuole gli stand-in di stubs/avvia.sh.
-' Le prove dei due lavori di Module1; quella degli aggiornamenti vuole gli stand-in di stubs/avvia.sh.
 Public Class ProveModule1
     Private Function NuovaCartella() As String
         NuovaCartella = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
