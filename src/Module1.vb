@@ -87,7 +87,7 @@ Module Module1
             ' An empty path means the dialog was cancelled, and End then closes the whole program.
             If CartellaDocfa <> "" Then
 
-                My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\" + "OK_GeoPlan.TXT", CartellaDocfa, False, System.Text.Encoding.ASCII) 'deriva da quando l'utente deve comunicare dove sta Docfa! La salva nel file di settaggio
+                My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\" + "OK_GeoPlan.TXT", CartellaDocfa, False, New System.Text.UTF8Encoding(False)) 'deriva da quando l'utente deve comunicare dove sta Docfa! La salva nel file di settaggio
 
 
 

@@ -20,6 +20,18 @@ Public Class ProveModule1
     End Sub
 
     <Fact>
+    Public Sub CartellaSceltaConAccentiSalvata() 'vuole un display (xvfb-run)
+        CartellaOK_Geo = NuovaCartella()
+        Dim docfa = Directory.CreateDirectory(NuovaCartella() + "\Docfà").FullName
+        Global.OK_ArchiviDocfa.My.MyProject.Forms.Form1.FolderBrowserDialog1.SelectedPath = docfa
+        Dim timer As New Windows.Forms.Timer With {.Interval = 500, .Enabled = True}
+        AddHandler timer.Tick, Sub() Windows.Forms.Application.OpenForms.OfType(Of Windows.Forms.Form).Last().AcceptButton.PerformClick() 'OK nella finestra di scelta
+        CaricaCartellaDefaultDocfa()
+        timer.Dispose()
+        Assert.Equal(docfa, File.ReadAllText(Path.Combine(CartellaOK_Geo, "OK_GeoPlan.TXT")))
+    End Sub
+
+    <Fact>
     Public Sub AggiornamentiDallaPaginaServita()
         CartellaOK_Geo = NuovaCartella()
         VerificaAggiornamenti()
