@@ -32,12 +32,8 @@ Module Module1
             MsgBox("NON sei connesso alla rete!")
             Exit Sub
         End If
-        Dim indirizzoRemoto As String
-        Dim percorsoLocale As String
-        indirizzoRemoto = "https://www.agenziaentrate.gov.it/portale/web/guest/software-docfa-4005"
-        percorsoLocale = CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt"
-        FileRemoto = indirizzoRemoto
-        FileLocale = percorsoLocale
+        FileRemoto = "https://www.agenziaentrate.gov.it/portale/web/guest/software-docfa-4005"
+        FileLocale = CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt"
         DownLoadDiretto()
         Dim a As String
         Dim Lista1
@@ -59,12 +55,11 @@ Module Module1
         a = Replace(a, "</li>", "")
         a = Replace(a, vbTab, "")
         My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt", a, False, New System.Text.UTF8Encoding(False))
-        a = CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt"
         Dim anotepadLocation As String
         anotepadLocation = Environment.GetFolderPath(Environment.SpecialFolder.System)
 
 
-        Process.Start(anotepadLocation & "\NOTEPAD.EXE", a)
+        Process.Start(anotepadLocation & "\NOTEPAD.EXE", FileLocale)
     End Sub
     Public Sub CaricaCartellaDefaultDocfa() 'Settaggio cartella di Docfa, lo salva
         If Dir(CartellaOK_Geo + "\" + "plani" + ".emp") <> "" Then Kill(CartellaOK_Geo + "\" + "plani" + ".emp")
