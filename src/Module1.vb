@@ -35,31 +35,31 @@ Module Module1
         FileRemoto = "https://www.agenziaentrate.gov.it/portale/web/guest/software-docfa-4005"
         FileLocale = CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt"
         DownLoadDiretto()
-        Dim a As String
-        Dim Lista1
+        Dim testo As String
+        Dim pezzi
 
-        a = My.Computer.FileSystem.ReadAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt")
-        Lista1 = Split(a, "<li>in data",, CompareMethod.Binary)
-        a = ""
+        testo = My.Computer.FileSystem.ReadAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt")
+        pezzi = Split(testo, "<li>in data",, CompareMethod.Binary)
+        testo = ""
         ' Piece 0 is the page text before the first "<li>in data" and is skipped, as is the last
         ' piece. With no marker on the page, UBound is 0, the loop never runs and the file ends up
         ' empty.
-        For i = 1 To UBound(Lista1) - 1
-            a = a + Trim(Lista1(i))
+        For i = 1 To UBound(pezzi) - 1
+            testo = testo + Trim(pezzi(i))
         Next
         ' The punctuated endings must go before the bare "</li>", otherwise their ";", "," or "."
         ' would stay in the text.
-        a = Replace(a, ";</li>", "")
-        a = Replace(a, ",</li>", "")
-        a = Replace(a, ".</li>", "")
-        a = Replace(a, "</li>", "")
-        a = Replace(a, vbTab, "")
-        My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt", a, False, New System.Text.UTF8Encoding(False))
-        Dim anotepadLocation As String
-        anotepadLocation = Environment.GetFolderPath(Environment.SpecialFolder.System)
+        testo = Replace(testo, ";</li>", "")
+        testo = Replace(testo, ",</li>", "")
+        testo = Replace(testo, ".</li>", "")
+        testo = Replace(testo, "</li>", "")
+        testo = Replace(testo, vbTab, "")
+        My.Computer.FileSystem.WriteAllText(CartellaOK_Geo + "\tempdocfa\aggiornamenti.txt", testo, False, New System.Text.UTF8Encoding(False))
+        Dim cartellaNotepad As String
+        cartellaNotepad = Environment.GetFolderPath(Environment.SpecialFolder.System)
 
 
-        Process.Start(anotepadLocation & "\NOTEPAD.EXE", FileLocale)
+        Process.Start(cartellaNotepad & "\NOTEPAD.EXE", FileLocale)
     End Sub
     Public Sub CaricaCartellaDefaultDocfa() 'Settaggio cartella di Docfa, lo salva
         If Dir(CartellaOK_Geo + "\" + "plani" + ".emp") <> "" Then Kill(CartellaOK_Geo + "\" + "plani" + ".emp")
